@@ -22,8 +22,8 @@ mariadb < src/db/softuser.sql
 grep -q "db.softsite.example" /etc/hosts || \
   echo "127.0.0.1 db.softsite.example p4p.sogou.com xuri.p4p.sogou.com" >> /etc/hosts
 
-dotnet build stubs/console/console.vbproj -nologo -v q
-dotnet build tests/tests.vbproj -nologo -v q
+dotnet build stubs/console/console.vbproj -nologo -v q -clp:ErrorsOnly
+dotnet build tests/tests.vbproj -nologo -v q -clp:ErrorsOnly
 
 export LANG=C.UTF-8 MONO_IOMAP=all MONO_BROWSER_ENGINE=webkit
 if ! curl -s -o /dev/null --max-time 2 http://p4p.sogou.com/; then
