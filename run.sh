@@ -7,7 +7,7 @@ cd "$(dirname "$0")"
 root=$(pwd)
 
 need=()
-for p in mono-complete xvfb xauth mariadb-server curl; do
+for p in mono-complete xvfb xauth mariadb-server curl xdg-utils; do
   dpkg -s "$p" >/dev/null 2>&1 || need+=("$p")
 done
 if [ ${#need[@]} -gt 0 ]; then

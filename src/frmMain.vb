@@ -357,6 +357,8 @@ Public Class frmMain
     End Sub
 
     Private Sub lstBasicKw_AfterLabelEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles lstBasicKw.AfterLabelEdit
+        ' The event comes before the ListView takes the new label, so it is set here before saving.
+        If e.Label IsNot Nothing Then lstBasicKw.Items(e.Item).Text = e.Label
 
         ListViewToTxt(Environment.CurrentDirectory & "\BasicKeyWord.txt", lstBasicKw, 1)
 
@@ -897,8 +899,9 @@ getp2:
     End Sub
 
     Private Sub lstSimilarKw_AfterLabelEdit1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles lstSimilarKw.AfterLabelEdit
+        If e.Label IsNot Nothing Then lstSimilarKw.Items(e.Item).Text = e.Label
 
-        ListViewToTxt(Environment.CurrentDirectory & "\similarKeyWord.txt", lstSimilarKw, 3)
+        ListViewToTxt(Environment.CurrentDirectory & "\SimilarKeyWord.txt", lstSimilarKw, 3)
 
     End Sub
 

@@ -100,7 +100,8 @@ Module modComm
     Public Sub OpenUrl(strUrl As String)
         On Error Resume Next
         Application.DoEvents()
-        System.Diagnostics.Process.Start(strUrl)  '打开链接
+        ' Mono's shell execute opens no URL on Linux, so there the URL goes to xdg-open.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", strUrl) Else System.Diagnostics.Process.Start(strUrl)  '打开链接
     End Sub
     ''' <summary>
     ''' Creates the HKCU subkey if it is missing. An absent value returns Nothing, which Trim turns

@@ -36,6 +36,12 @@ Public Module Ui
         host.Invoke(a)
     End Sub
 
+    ' Starts the action on the UI thread and returns at once (for a run that the test then pauses or stops).
+    Public Sub Post(a As Action)
+        Start()
+        host.BeginInvoke(a)
+    End Sub
+
     Public Function Run(Of T)(f As Func(Of T)) As T
         Start()
         Return CType(host.Invoke(f), T)

@@ -193,7 +193,11 @@ Namespace Mono.WebKit
                         html = "<html><head><title>无法显示网页</title></head><body><p>无法显示网页：" &
                             Global.System.Net.WebUtility.HtmlEncode(ex.Message) & "</p></body></html>"
                     End Try
-                    host.BeginInvoke(New Action(Sub() Commit(id, finalUrl, html, addToHistory)))
+                    Try
+                        host.BeginInvoke(New Action(Sub() Commit(id, finalUrl, html, addToHistory)))
+                    Catch ex As Global.System.InvalidOperationException
+                        ' The pane was closed while the page loaded.
+                    End Try
                 End Sub)
         End Sub
 
