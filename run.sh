@@ -19,6 +19,8 @@ if ! mariadb-admin ping >/dev/null 2>&1; then
   service mariadb start >/dev/null
 fi
 mariadb < src/db/softuser.sql
+# A test run cut off inside the database-refusal test leaves the program's account locked.
+mariadb -e "ALTER USER 'softuser'@'localhost' ACCOUNT UNLOCK; ALTER USER 'softuser'@'127.0.0.1' ACCOUNT UNLOCK"
 grep -q "db.softsite.example" /etc/hosts || \
   echo "127.0.0.1 db.softsite.example p4p.sogou.com xuri.p4p.sogou.com" >> /etc/hosts
 

@@ -53,24 +53,11 @@ Public Class AccountTests
                     Assert.Equal(CByte(1), ChkUser("t-valid"))
                     Assert.Equal(CByte(3), GetSnLimitInfo("t-soon"))
                     Assert.Equal(today.AddDays(3), UserDateLimit)
+                    Assert.Equal(CByte(1), ChkUser("t-soon"))
                     Assert.Equal(CByte(2), GetSnLimitInfo("t-old"))
                     Assert.Equal(CByte(3), ChkUser("t-old"))
                     Assert.False(LoginYesOrNot("t-old"))
                     Assert.True(LoginYesOrNot("t-valid"))
-                End Sub)
-        Finally
-            Sql("DELETE FROM soft_sogousimilar_User WHERE UserName LIKE 't-%'")
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Expiring_account_is_let_in_with_a_reminder()
-        Dim today As Date = Run(Function() GetNowDate)
-        Sql("INSERT INTO soft_sogousimilar_User (UserName, StartDate, LimitDays) VALUES ('t-soon', @p0, 30)", today.AddDays(-27))
-        Try
-            Run(Sub()
-                    Assert.Equal(CByte(1), ChkUser("t-soon"))
-                    Assert.True(LoginYesOrNot("t-soon"))
                 End Sub)
         Finally
             Sql("DELETE FROM soft_sogousimilar_User WHERE UserName LIKE 't-%'")

@@ -63,16 +63,18 @@ Public Class BrowserTests
         WaitLoaded()
         Assert.Equal("b " & Site & "b", Shown())
 
-        Run(Sub() Main.ToolRefresh.PerformClick())
-        Assert.Equal(WebBrowserReadyState.Loading, Run(Function() Main.wbwMain.ReadyState))
+        Run(Sub()
+                Main.ToolRefresh.PerformClick()
+                Assert.Equal(WebBrowserReadyState.Loading, Main.wbwMain.ReadyState)
+            End Sub)
         WaitLoaded()
         Assert.Equal("b " & Site & "b", Shown())
 
         Run(Sub()
                 Main.wbwMain.Navigate(Site & "slow")
                 Main.ToolStop.PerformClick()
+                Assert.Equal(WebBrowserReadyState.Complete, Main.wbwMain.ReadyState)
             End Sub)
-        Assert.Equal(WebBrowserReadyState.Complete, Run(Function() Main.wbwMain.ReadyState))
         Thread.Sleep(3500)
         Assert.Equal("b " & Site & "b", Shown())
     End Sub

@@ -24,8 +24,9 @@ Public Class FetchTests
         If Run(Function() VipUserID) <> "demo" Then SignIn()
     End Sub
 
+    ' Read on the UI thread, inside WaitFor.
     Private Shared Function Info() As String
-        Return Run(Function() My.MyProject.Forms.frmShowErrorInfo.txtErrorInfo.Text)
+        Return My.MyProject.Forms.frmShowErrorInfo.txtErrorInfo.Text
     End Function
 
     ' Rows of the related list whose keyword holds the basic keyword, each with two figures 1 to 100.

@@ -167,11 +167,17 @@ Public Class ListTests
 
                 Fill(Basic, "关闭前")
                 Fill(Similar, "关闭前相关" & vbTab & "1" & vbTab & "2")
+                ' The program's own FormClosing handler runs first; the window then stays for the other tests.
+                AddHandler Main.FormClosing, AddressOf KeepOpen
                 Main.Close()
+                RemoveHandler Main.FormClosing, AddressOf KeepOpen
+                Assert.True(Main.Visible)
             End Sub)
         Assert.Equal({"关闭前"}, Saved("BasicKeyWord.txt"))
         Assert.Equal({"关闭前相关" & vbTab & "1" & vbTab & "2"}, Saved("SimilarKeyWord.txt"))
-        Run(Sub() Main.Show())
-        WaitFor(Function() Not Main.tmrSeoClick.Enabled AndAlso Basic.Items.Count = 1 AndAlso Main.wbwMain.ReadyState = WebBrowserReadyState.Complete)
+    End Sub
+
+    Private Shared Sub KeepOpen(sender As Object, e As FormClosingEventArgs)
+        e.Cancel = True
     End Sub
 End Class

@@ -31,10 +31,18 @@ Public Module Ui
         End Get
     End Property
 
+    ' An action waits until no page is half loaded and no message box is open, so that it does not
+    ' run inside the program's own event handlers (wbwMain_Navigated pumps messages).
     Public Sub Run(a As Action)
         Start()
+        WaitFor(AddressOf Quiet)
         host.Invoke(a)
     End Sub
+
+    Private Function Quiet() As Boolean
+        Return Main.wbwMain.ReadyState = WebBrowserReadyState.Complete AndAlso
+            Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
+    End Function
 
     ' Starts the action on the UI thread and returns at once (for a run that the test then pauses or stops).
     Public Sub Post(a As Action)
@@ -44,13 +52,14 @@ Public Module Ui
 
     Public Function Run(Of T)(f As Func(Of T)) As T
         Start()
+        WaitFor(AddressOf Quiet)
         Return CType(host.Invoke(f), T)
     End Function
 
     ' Lets the UI thread work until the condition holds.
     Public Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Integer = 30)
         Dim until As Date = Now.AddSeconds(seconds)
-        Do Until Run(cond)
+        Do Until CBool(host.Invoke(cond))
             If Now > until Then Throw New TimeoutException("condition not met")
             Thread.Sleep(100)
         Loop

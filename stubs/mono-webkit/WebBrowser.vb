@@ -14,14 +14,13 @@ Namespace Mono.WebKit
         Private loading As Boolean
         Private ReadOnly cookies As New Global.System.Net.CookieContainer
         Private isOffline As Boolean
-        ' No page is rendered: the pane shows the page's text.
-        Private ReadOnly view As New Global.System.Windows.Forms.TextBox With {.Multiline = True, .ScrollBars = Global.System.Windows.Forms.ScrollBars.Vertical}
+        ' No page is rendered: the pane shows the page's form fields and buttons, then its text.
+        Private ReadOnly view As New Global.System.Windows.Forms.FlowLayoutPanel With {.FlowDirection = Global.System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False, .AutoScroll = True}
 
         Public Overrides Function Load(handle As IntPtr, width As Integer, height As Integer) As Boolean
             host = Global.System.Windows.Forms.Control.FromHandle(handle)
             HtmlNode.ElementsFlags.Remove("form")
             view.Dock = Global.System.Windows.Forms.DockStyle.Fill
-            view.ReadOnly = True
             host.Controls.Add(view)
             Return True
         End Function
@@ -225,6 +224,29 @@ Namespace Mono.WebKit
             End Using
         End Function
 
+        Private Sub ShowPage()
+            view.Controls.Clear()
+            Dim p As Page = page
+            For Each n As HtmlNode In p.Html.DocumentNode.Descendants().Where(Function(x) x.Name = "input" OrElse x.Name = "textarea" OrElse x.Name = "button").ToList()
+                Dim el As New Element(p, n)
+                Dim kind As String = n.GetAttributeValue("type", If(n.Name = "input", "text", "submit")).ToLowerInvariant()
+                If kind = "submit" OrElse kind = "image" Then
+                    Dim b As New Global.System.Windows.Forms.Button With {.Text = If(el.GetAttribute("value"), "").Trim(), .AutoSize = True}
+                    If b.Text = "" Then b.Text = el.InnerText.Trim()
+                    AddHandler b.Click, Sub() p.Click(el)
+                    view.Controls.Add(b)
+                ElseIf n.Name = "textarea" OrElse kind = "text" OrElse kind = "password" Then
+                    Dim t As New Global.System.Windows.Forms.TextBox With {.Width = 300, .UseSystemPasswordChar = (kind = "password")}
+                    t.Text = If(n.Name = "textarea", el.InnerText, el.GetAttribute("value"))
+                    AddHandler t.TextChanged, Sub() If n.Name = "textarea" Then el.InnerText = t.Text Else el.SetAttribute("value", t.Text)
+                    view.Controls.Add(New Global.System.Windows.Forms.Label With {.Text = n.GetAttributeValue("name", ""), .AutoSize = True})
+                    view.Controls.Add(t)
+                End If
+            Next
+            Dim text As String = page.Url & vbCrLf & vbCrLf & String.Join(vbCrLf, page.Body().InnerText.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) HtmlEntity.DeEntitize(l).Trim()).Where(Function(l) l <> ""))
+            view.Controls.Add(New Global.System.Windows.Forms.TextBox With {.Multiline = True, .ReadOnly = True, .Text = text, .Width = Math.Max(300, view.ClientSize.Width - 25), .Height = 400, .ScrollBars = Global.System.Windows.Forms.ScrollBars.Vertical})
+        End Sub
+
         Private Sub Commit(id As Integer, url As String, html As String, addToHistory As Boolean)
             If id <> loadId Then Return
             loading = False
@@ -236,7 +258,7 @@ Namespace Mono.WebKit
             ElseIf index >= 0 Then
                 history(index) = url
             End If
-            view.Text = url & vbCrLf & vbCrLf & String.Join(vbCrLf, page.Body().InnerText.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) HtmlEntity.DeEntitize(l).Trim()).Where(Function(l) l <> ""))
+            ShowPage()
             RaiseLoadCommited(url)
             RaiseProgressChanged(100, 100)
             RaiseLoadFinished(url)
