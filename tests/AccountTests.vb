@@ -66,6 +66,8 @@ Public Class AccountTests
 
     <Fact>
     Public Sub Database_error_refuses_sign_in()
+        ' The program must have started (LoadConfig) before its account is refused.
+        Start()
         Root("ALTER USER 'softuser'@'localhost' ACCOUNT LOCK; ALTER USER 'softuser'@'127.0.0.1' ACCOUNT LOCK")
         Try
             Run(Sub()

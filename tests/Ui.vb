@@ -85,7 +85,7 @@ Public Module Ui
         Next
     End Sub
 
-    Private Sub Start()
+    Public Sub Start()
         If host IsNot Nothing Then Return
         Directory.CreateDirectory(Work)
         File.WriteAllText(Path.Combine(Work, "BasicKeyWord.txt"), "鲜花" & vbCrLf & "绿植" & vbCrLf, Text.Encoding.Default)

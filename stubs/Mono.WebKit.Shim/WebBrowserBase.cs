@@ -46,6 +46,5 @@ namespace Mono.WebKit.Shim
         protected void RaiseLoadCommited(string uri) { LoadCommited?.Invoke(this, new LoadCommitedEventArgs(uri)); }
         protected void RaiseProgressChanged(int progress, int max) { ProgressChanged?.Invoke(this, new ProgressChangedEventArgs(progress, max)); }
         protected void RaiseLoadFinished(string uri) { LoadFinished?.Invoke(this, new LoadFinishedEventArgs(uri)); }
-        protected void RaiseStatusChanged(string message) { StatusChanged?.Invoke(this, new StatusChangedEventArgs(message, 0)); }
     }
 }
