@@ -21,8 +21,9 @@ fi
 mariadb < src/db/softuser.sql
 # A test run cut off inside the database-refusal test leaves the program's account locked.
 mariadb -e "ALTER USER 'softuser'@'localhost' ACCOUNT UNLOCK; ALTER USER 'softuser'@'127.0.0.1' ACCOUNT UNLOCK"
-grep -q "db.softsite.example" /etc/hosts || \
-  echo "127.0.0.1 db.softsite.example p4p.sogou.com xuri.p4p.sogou.com" >> /etc/hosts
+for h in db.softsite.example www.softsite.example www.softhost.example p4p.sogou.com xuri.p4p.sogou.com; do
+  grep -qE "^127\.0\.0\.1\s(.*\s)?${h//./\\.}(\s|$)" /etc/hosts || echo "127.0.0.1 $h" >> /etc/hosts
+done
 
 dotnet build stubs/console/console.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build tests/tests.vbproj -nologo -v q -clp:ErrorsOnly

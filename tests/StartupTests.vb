@@ -7,6 +7,7 @@ Public Class StartupTests
                 Assert.Equal(CByte(10), SEOkyNum)
             End Sub)
         Assert.Equal("红阳搜狗竞价相关词批量获取工具 V2012 build 09.20 - www.softsite.example", StartTitle)
+        Assert.Equal("www.softsite.example/", StartPage)
         Assert.Equal({"鲜花", "绿植"}, StartBasic)
         Assert.Equal({"鲜花价格" & vbTab & "40" & vbTab & "7"}, StartSimilar)
     End Sub

@@ -10,7 +10,7 @@ Public Module Ui
     Public Answer As DialogResult = DialogResult.Yes
     Public SavePath As String
     Public ReadOnly Messages As New List(Of String)
-    Public StartTitle As String, StartBasic As String(), StartSimilar As String()
+    Public StartTitle As String, StartPage As String, StartBasic As String(), StartSimilar As String()
     Private host As Control
 
     Public ReadOnly Property Main As frmMain
@@ -111,6 +111,7 @@ Public Module Ui
         WaitFor(Function() Not Main.tmrSeoClick.Enabled AndAlso Similar.Items.Count > 0 AndAlso Main.wbwMain.ReadyState = WebBrowserReadyState.Complete)
         Run(Sub()
                 StartTitle = Main.Text
+                StartPage = Main.wbwMain.DocumentTitle
                 StartBasic = Rows(Basic)
                 StartSimilar = Rows(Similar)
             End Sub)

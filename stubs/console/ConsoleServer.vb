@@ -1,7 +1,10 @@
 ' Stand-in for the ad platform's web console: the sign-in page (p4p.sogou.com), the index page whose
 ' header names the account, and the keyword tool with its paged results (xuri.p4p.sogou.com). It
 ' serves the markup that frmMain and modAdmin read. Related words and figures are computed from the
-' keyword sent. Usage: mono console.exe [port] (80 by default; /etc/hosts points the hosts here).
+' keyword sent. It also stands in for the maker's site (www.softsite.example, the configured home page)
+' and its online counter and ad strip (www.softhost.example): any request for those two hosts gets a
+' plain page naming the host and path asked for. Usage: mono console.exe [port] (80 by default;
+' /etc/hosts points the hosts here).
 Public Module ConsoleServer
     Public Const ToolPath As String = "/wordrecom/init.action"
     Public Const PageSize As Integer = 10
@@ -48,7 +51,12 @@ Public Module ConsoleServer
             Case "xuri.p4p.sogou.com/wordrecom/search.action"
                 html = ToolPage(Trim(query("kw")), Math.Max(1, Val(query("page"))))
             Case Else
-                html = SignInPage("")
+                Dim asked As String = HttpUtility.HtmlEncode(req.Url.Host & req.Url.AbsolutePath)
+                If req.Url.Host = "www.softsite.example" OrElse req.Url.Host = "www.softhost.example" Then
+                    html = "<html><head><title>" & asked & "</title></head><body><p>" & asked & "</p></body></html>"
+                Else
+                    html = SignInPage("")
+                End If
         End Select
         Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes(html)
         c.Response.ContentType = "text/html; charset=utf-8"
