@@ -1,6 +1,7 @@
 Imports MySql.Data.MySqlClient
 
 ' The start-up update check and the account rules that the sign-in rests on.
+<Collection("ui")>
 Public Class AccountTests
     Private Shared Sub Sql(cmd As String, ParamArray args As Object())
         Using c As New MySqlConnection("server=db.softsite.example;user id=softuser;password=<DB_PASSWORD>;database=softuser")

@@ -1,3 +1,4 @@
+<Collection("ui")>
 Public Class AddKwTests
     Private Shared Function Saved() As String()
         Return File.ReadAllLines(Path.Combine(Work, "BasicKeyWord.txt"), Text.Encoding.Default)

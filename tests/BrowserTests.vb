@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports System.Threading
 
 ' The browser bar and the address box, on pages served here on 127.0.0.1.
+<Collection("ui")>
 Public Class BrowserTests
     Private Const Site As String = "http://127.0.0.1:18431/"
     Private Shared server As HttpListener

@@ -1,4 +1,5 @@
 ' Sign-in and the fetch jobs, against the console stand-in that run.sh starts.
+<Collection("ui")>
 Public Class FetchTests
     Private Const Tool As String = "http://xuri.p4p.sogou.com/wordrecom/init.action?tool_nav=3&http_request_head_menu_param=2,3"
 

@@ -1,6 +1,7 @@
 Imports System.Reflection
 
 ' The list, menu and window jobs, through frmMain's own handlers as a user triggers them.
+<Collection("ui")>
 Public Class ListTests
     Private Shared Function Saved(name As String) As String()
         Return File.ReadAllLines(Path.Combine(Work, name), Text.Encoding.Default)

@@ -1,3 +1,4 @@
+<Collection("ui")>
 Public Class StartupTests
     <Fact>
     Public Sub Start_fills_settings_title_and_both_lists()

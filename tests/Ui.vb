@@ -3,6 +3,20 @@ Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+' Every test class is in this collection, so its one fixture is disposed after the last test.
+<CollectionDefinition("ui")>
+Public Class UiCollection
+    Implements ICollectionFixture(Of UiFixture)
+End Class
+
+Public Class UiFixture
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Finish()
+    End Sub
+End Class
+
 ' Runs the program's forms on one UI thread for all tests, as the program itself runs them, and
 ' answers the modal message boxes and the save dialog that the jobs show.
 Public Module Ui
@@ -12,6 +26,7 @@ Public Module Ui
     Public ReadOnly Messages As New List(Of String)
     Public StartTitle As String, StartPage As String, StartBasic As String(), StartSimilar As String()
     Private host As Control
+    Private uiThread As Thread
 
     Public ReadOnly Property Main As frmMain
         Get
@@ -107,6 +122,7 @@ Public Module Ui
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
         t.Start()
+        uiThread = t
         ready.WaitOne()
         WaitFor(Function() Not Main.tmrSeoClick.Enabled AndAlso Similar.Items.Count > 0 AndAlso Main.wbwMain.ReadyState = WebBrowserReadyState.Complete)
         Run(Sub()
@@ -115,6 +131,18 @@ Public Module Ui
                 StartBasic = Rows(Basic)
                 StartSimilar = Rows(Similar)
             End Sub)
+    End Sub
+
+    ' Closes the program's window as a user closes it (the lists are saved), then ends the UI thread's
+    ' message loop and waits for it: a thread left in Application.Run keeps mono's test process alive.
+    ' A loop of the program's that pumps messages (Pause, DoEvents) swallows the quit message, so it
+    ' is sent again until the thread has left Application.Run.
+    Public Sub Finish()
+        If host Is Nothing Then Return
+        Run(Sub() Main.Close())
+        Do Until uiThread.Join(1000)
+            host.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
+        Loop
     End Sub
 
     Private Sub AnswerDialogs(sender As Object, e As EventArgs)
