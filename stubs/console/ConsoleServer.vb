@@ -51,8 +51,8 @@ Public Module ConsoleServer
             Case "xuri.p4p.sogou.com/wordrecom/search.action"
                 html = ToolPage(Trim(query("kw")), Math.Max(1, Val(query("page"))))
             Case Else
-                Dim asked As String = HttpUtility.HtmlEncode(req.Url.Host & req.Url.AbsolutePath)
                 If req.Url.Host = "www.softsite.example" OrElse req.Url.Host = "www.softhost.example" Then
+                    Dim asked As String = HttpUtility.HtmlEncode(req.Url.Host & req.Url.AbsolutePath)
                     html = "<html><head><title>" & asked & "</title></head><body><p>" & asked & "</p></body></html>"
                 Else
                     html = SignInPage("")
