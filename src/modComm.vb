@@ -118,6 +118,8 @@ Module modComm
         ' Reopens the key as writable after a possible CreateSubKey.
         Key1 = Key1.OpenSubKey(RegPath, True)
         GetReg = Key1.GetValue(RegValue)
+        Key1.Close()
+        Root.Close()
     End Function
     Public Sub WriteReg(ByVal RegPath As String, ByVal RegValue As String, ByVal txtValue As String)   '写入注册表
         On Error Resume Next
@@ -129,6 +131,8 @@ Module modComm
         End If
         Key1 = Key1.OpenSubKey(RegPath, True)
         Key1.SetValue(RegValue, txtValue)
+        Key1.Close()
+        Root.Close()
     End Sub
     Public Sub LoadSetSoftStartDate()
         On Error Resume Next
@@ -237,9 +241,9 @@ Module modComm
             If Code < 0 Then Code = Code + 65536
             If (Code And &HFF80) = 0 Then
                 szRet = szRet & szChar
-            ElseIf (Code And &HF000) = 0 Then
+            ElseIf (Code And &HF800) = 0 Then
                 szTemp = "%" & _
-                Hex(Code \ 64 Or &HC0) & _
+                Hex(Code \ 64 Or &HC0) & "%" & _
                 Hex(Code And &H3F Or &H80)
                 szRet = szRet & szTemp
             Else
