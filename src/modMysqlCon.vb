@@ -25,16 +25,16 @@ Module modMysqlCon
     '执行 MysqlCMD语句
     Public Function ExecuteMySqlCMD(ByRef iconn As MySqlConnection, ByRef MySqlCMD As String, Optional ByRef Err As String = "") As Boolean
         Application.DoEvents()
-        ' Line breaks are removed, not replaced by spaces, so words on either side of a break join
-        ' together. MySqlCMD is ByRef, so the caller's string changes too.
-        MySqlCMD = Replace(MySqlCMD, vbCr, "")
-        MySqlCMD = Replace(MySqlCMD, vbLf, "")
+        ' Line breaks become spaces, so words on either side of a break stay apart. MySqlCMD is
+        ' ByRef, so the caller's string changes too.
+        MySqlCMD = Replace(MySqlCMD, vbCr, " ")
+        MySqlCMD = Replace(MySqlCMD, vbLf, " ")
         Err = ""
         Dim myCom As MySqlCommand = Nothing
         Dim myReader As MySqlDataReader = Nothing
         ' Each non-empty piece between semicolons runs as its own command. A ";" inside a quoted
-        ' literal splits as well.
-        Dim CmdArray() As String = Split(MySqlCMD, ";")
+        ' literal does not split: only one followed by whole literals up to the end does.
+        Dim CmdArray() As String = System.Text.RegularExpressions.Regex.Split(MySqlCMD, ";(?=(?:[^'""]|'(?:[^'\\]|\\.)*'|""(?:[^""\\]|\\.)*"")*$)")
         Dim CmdStr As String
         If CmdArray Is Nothing Then ExecuteMySqlCMD = False : Exit Function
         Try
@@ -53,8 +53,8 @@ Module modMysqlCon
     '执行 MysqlCMD语句
     Public Function ExecuteMySqlCMD(ByRef iconn As MySqlConnection, ByRef MySqlCMD As String, ByRef iDataTable As DataTable, Optional ByRef iMySqlDataAdapter As MySqlDataAdapter = Nothing, Optional ByRef iMySqlCommandBuilder As MySqlCommandBuilder = Nothing, Optional ByRef Err As String = "") As Boolean
         Application.DoEvents()
-        MySqlCMD = Replace(MySqlCMD, vbCr, "")
-        MySqlCMD = Replace(MySqlCMD, vbLf, "")
+        MySqlCMD = Replace(MySqlCMD, vbCr, " ")
+        MySqlCMD = Replace(MySqlCMD, vbLf, " ")
         Err = ""
         Dim Str() As String = Split(MySqlCMD, ";")
         If Str Is Nothing Then ExecuteMySqlCMD = False : Exit Function

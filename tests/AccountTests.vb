@@ -66,6 +66,24 @@ Public Class AccountTests
     End Sub
 
     <Fact>
+    Public Sub Sql_runs_across_line_breaks_and_keeps_semicolons_in_literals()
+        Try
+            Run(Sub()
+                    Dim dt As Data.DataTable = Nothing
+                    Assert.True(OpenMysqlConn())
+                    Assert.True(ExecuteMySqlCMD(MyConn, "SELECT QQ" & vbCrLf & "FROM soft_sogousimilar_config", dt))
+                    Assert.Equal("12345678", dt.Rows(0)(0))
+                    Assert.True(ExecuteMySqlCMD(MyConn, "INSERT INTO soft_sogousimilar_User (UserName, StartDate, LimitDays)" & vbCrLf & "VALUES ('t-a;b', '2026-01-01', 1);"))
+                    ExecuteMySqlCMD(MyConn, "SELECT UserName FROM soft_sogousimilar_User WHERE UserName LIKE 't-a%'", dt)
+                    Assert.Equal("t-a;b", dt.Rows(0)(0))
+                    CloseMySqlConn()
+                End Sub)
+        Finally
+            Sql("DELETE FROM soft_sogousimilar_User WHERE UserName LIKE 't-%'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Database_error_refuses_sign_in()
         ' The program must have started (LoadConfig) before its account is refused.
         Start()
