@@ -28,11 +28,11 @@ Err_Proc:
         On Error Resume Next
         Application.DoEvents()
         Dim sw As New StreamWriter(strFilePath, False, System.Text.Encoding.Default)
-        ' Every piece is written with a line ending. Text that already ends in CRLF, such as "a" &
-        ' vbCrLf, is saved with an extra empty line.
+        ' Every piece is written with a line ending, except the empty piece after a final CRLF, so
+        ' text read by ReadTxt is saved without an extra empty line.
         Dim ArrStr() As String = Split(strText, vbCrLf)
         For i = 0 To UBound(ArrStr)
-            sw.WriteLine(ArrStr(i))
+            If i < UBound(ArrStr) Or ArrStr(i) <> "" Then sw.WriteLine(ArrStr(i))
         Next
         sw.Close()
     End Sub
