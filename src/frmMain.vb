@@ -5,6 +5,8 @@ Public Class frmMain
     Public Delegate Sub DelegateSub(ByVal txtPath As String, ByVal lstName As ListView, ByVal lei As Byte)
     Private boolPause As Boolean
     Private boolStop As Boolean
+    ' True while btnStart_Click's loop over the basic keywords runs.
+    Private boolRunning As Boolean
 
     Private lngStartTime As Long
 
@@ -633,8 +635,10 @@ Public Class frmMain
         ' fetched. It is turned back on only when the run completes.
         lstBasicKw.MultiSelect = False
 
+        If boolStop Then intThisNum = 0
         boolPause = False
         boolStop = False
+        boolRunning = True
 
         btnStart.Enabled = False
         btnPause.Enabled = True
@@ -647,7 +651,9 @@ Public Class frmMain
         For i = intThisNum To lstBasicKw.Items.Count - 1
             Application.DoEvents()
 
-            If boolPause Then
+            ' A stop wins over a pause that has not yet taken effect.
+            If boolPause And Not boolStop Then
+                boolRunning = False
                 ShowErrorInfo("已成功暂停获取，您可以点击【继续】按钮，继续未完成的获取任务……", 0, False)
 
                 Exit Sub
@@ -655,7 +661,9 @@ Public Class frmMain
                 ' Set both flags back to True, because sorting and the address bar treat that pair
                 ' as "idle".
                 boolPause = True
+                boolRunning = False
                 intThisNum = 0
+                btnStart.Enabled = True
                 ShowErrorInfo("已成功结束本次获取任务……", 0, False)
 
                 Exit Sub
@@ -680,6 +688,7 @@ Public Class frmMain
         intThisNum = 0
         boolPause = True
         boolStop = True
+        boolRunning = False
 
         btnStart.Enabled = True
         btnPause.Enabled = False
@@ -765,6 +774,8 @@ getp2:
             Dim i As Integer
             For i = 0 To UBound(SimilarKw)
                 Application.DoEvents()
+                ' A table with no related words splits into one empty keyword.
+                If SimilarKw(i) = "" Then Continue For
 
                 lstSimilarKw.Items.Add(Replace(SimilarKw(i), """", ""))
                 lstSimilarKw.Items(lstSimilarKw.Items.Count - 1).SubItems.Add(Replace(Ranks(i), """", ""))
@@ -780,9 +791,16 @@ getp2:
             herfclickTxt(wbwMain, "下一页", 75)
             Pause(500)
 
-            ' This wait after paging has no timeout, unlike the two above.
+            ' This wait after paging times out like the two above; on timeout the keyword ends
+            ' with the rows read so far, so the batch goes on.
+            lngStartTime = Timer1()
             Do While Not (wbwMain.ReadyState = WebBrowserReadyState.Complete And InStr(wbwMain.Document.Body.InnerHtml, "<TD>数据读取中…</TD>") = 0)
                 Application.DoEvents()
+
+                If Timer1() - lngStartTime > 3000 Then
+                    wbwMain.Stop()
+                    Exit Sub
+                End If
             Loop
         Loop
 
@@ -798,13 +816,14 @@ getp2:
     Private Sub btnPause_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPause.Click
         On Error Resume Next
 
-        ' Resuming re-enters btnStart_Click, which picks up at its Static intThisNum. Pausing only
-        ' sets the flag, and the running loop exits after the current keyword.
+        ' Resuming re-enters btnStart_Click, which picks up at its Static intThisNum; a loop that
+        ' has not yet reached the pause just goes on. Pausing only sets the flag, and the running
+        ' loop exits after the current keyword.
         If boolPause Then
             boolPause = False
             btnPause.Text = "暂 停"
 
-            btnStart_Click(Nothing, Nothing)
+            If Not boolRunning Then btnStart_Click(Nothing, Nothing)
         Else
             boolPause = True
             btnPause.Text = "继 续"
@@ -821,12 +840,13 @@ getp2:
         If MsgBox("确定结束本次相关词获取？（您也可以点【暂 停】按钮，等会儿可以继续获取）", vbYesNo + vbQuestion, "结束获取") = vbYes Then
             ShowErrorInfo("准备暂停，请稍等……" & vbCrLf & vbCrLf & "温馨提醒：正在等待当前基础词获取任务的结束，方可成功停止！", 0, False)
 
-            btnStart.Enabled = True
+            ' A running loop enables btnStart itself once it has noticed the stop.
+            btnStart.Enabled = Not boolRunning
             btnPause.Enabled = False
             btnStop.Enabled = False
 
-            ' Only the flag is set here. The running loop notices it before the next keyword,
-            ' resets intThisNum and returns, while the buttons are already re-enabled.
+            ' Only the flag is set here. The running loop notices it before the next keyword, resets
+            ' intThisNum and returns; a run stopped while paused starts from 0 when next started.
             boolStop = True
             btnPause.Text = "暂 停"
         End If

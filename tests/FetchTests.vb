@@ -89,7 +89,12 @@ Public Class FetchTests
             End Sub)
         Post(Sub() Main.btnStart.PerformClick())
         WaitFor(Function() Similar.Items.Count > 0)
-        Run(Sub() Main.btnPause.PerformClick())
+        ' Continue pressed before the pause has taken effect lets the same run go on; the next pause halts it.
+        Run(Sub()
+                Main.btnPause.PerformClick()
+                Main.btnPause.PerformClick()
+                Main.btnPause.PerformClick()
+            End Sub)
         WaitFor(Function() Info().Contains("已成功暂停"))
         Assert.Equal(25, RowsFor(Run(Function() Rows(Similar)), "甲"))
         Assert.Equal(25, Run(Function() Similar.Items.Count))
@@ -111,13 +116,32 @@ Public Class FetchTests
         Post(Sub() Main.btnStart.PerformClick())
         WaitFor(Function() Similar.Items.Count > 0)
         Answer = DialogResult.Yes
-        Run(Sub() Main.btnStop.PerformClick())
+        ' 开始获取 stays off until the run has ended its keyword and seen the stop.
+        Run(Sub()
+                Main.btnStop.PerformClick()
+                Assert.False(Main.btnStart.Enabled)
+            End Sub)
         WaitFor(Function() Info().Contains("已成功结束"))
         Assert.Equal(25, Run(Function() Similar.Items.Count))
         Run(Sub() Main.btnStart.PerformClick())
         Dim got As String() = Run(Function() Rows(Similar))
         Assert.Equal(75, got.Length)
         Assert.Equal(25, RowsFor(got.Skip(25).Take(25).ToArray(), "甲"))
+        ' A stop while paused: the next run starts from the first keyword too.
+        Post(Sub() Main.btnStart.PerformClick())
+        WaitFor(Function() Similar.Items.Count > 75)
+        Run(Sub() Main.btnPause.PerformClick())
+        WaitFor(Function() Info().Contains("已成功暂停"))
+        Run(Sub() Main.btnStop.PerformClick())
+        Run(Sub() Main.btnStart.PerformClick())
+        got = Run(Function() Rows(Similar))
+        Assert.Equal(150, got.Length)
+        Assert.Equal(25, RowsFor(got.Skip(100).Take(25).ToArray(), "甲"))
+    End Sub
+
+    <Fact>
+    Public Sub Keywords_are_percent_encoded_as_utf8()
+        Assert.Equal("a%C3%A9%E0%A4%95%E4%B8%AD", Run(Function() sUTF8("aéक中")))
     End Sub
 
     <Fact>
