@@ -45,7 +45,7 @@ Partial Class frmMain
         Me.btnClearKw1 = New System.Windows.Forms.Button()
         Me.btnAddKw = New System.Windows.Forms.Button()
         Me.lstBasicKw = New System.Windows.Forms.ListView()
-        Me.gropOpt = New System.Windows.Forms.GroupBox()
+        Me.grpOpt = New System.Windows.Forms.GroupBox()
         Me.btnStop = New System.Windows.Forms.Button()
         Me.btnPause = New System.Windows.Forms.Button()
         Me.btnStart = New System.Windows.Forms.Button()
@@ -79,7 +79,7 @@ Partial Class frmMain
         Me.btnDaoChu = New System.Windows.Forms.Button()
         Me.btnCopyKw2 = New System.Windows.Forms.Button()
         Me.btnClearKw2 = New System.Windows.Forms.Button()
-        Me.btnDelReport = New System.Windows.Forms.Button()
+        Me.btnDelRepeat = New System.Windows.Forms.Button()
         Me.lstSimilarKw = New System.Windows.Forms.ListView()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.ToolBack = New System.Windows.Forms.ToolStripButton()
@@ -93,7 +93,7 @@ Partial Class frmMain
         Me.MenuMain.SuspendLayout()
         Me.grpTop.SuspendLayout()
         Me.grpKwLst.SuspendLayout()
-        Me.gropOpt.SuspendLayout()
+        Me.grpOpt.SuspendLayout()
         Me.StatusStrip1.SuspendLayout()
         Me.menuBasicKw.SuspendLayout()
         Me.menuSimilarKw.SuspendLayout()
@@ -280,19 +280,19 @@ Partial Class frmMain
         Me.lstBasicKw.TabIndex = 4
         Me.lstBasicKw.UseCompatibleStateImageBehavior = False
         '
-        'gropOpt
+        'grpOpt
         '
-        Me.gropOpt.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.gropOpt.Controls.Add(Me.btnStop)
-        Me.gropOpt.Controls.Add(Me.btnPause)
-        Me.gropOpt.Controls.Add(Me.btnStart)
-        Me.gropOpt.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.gropOpt.Location = New System.Drawing.Point(12, 525)
-        Me.gropOpt.Name = "gropOpt"
-        Me.gropOpt.Size = New System.Drawing.Size(216, 49)
-        Me.gropOpt.TabIndex = 3
-        Me.gropOpt.TabStop = False
-        Me.gropOpt.Text = "获取相关词操作"
+        Me.grpOpt.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.grpOpt.Controls.Add(Me.btnStop)
+        Me.grpOpt.Controls.Add(Me.btnPause)
+        Me.grpOpt.Controls.Add(Me.btnStart)
+        Me.grpOpt.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.grpOpt.Location = New System.Drawing.Point(12, 525)
+        Me.grpOpt.Name = "grpOpt"
+        Me.grpOpt.Size = New System.Drawing.Size(216, 49)
+        Me.grpOpt.TabIndex = 3
+        Me.grpOpt.TabStop = False
+        Me.grpOpt.Text = "获取相关词操作"
         '
         'btnStop
         '
@@ -495,7 +495,7 @@ Partial Class frmMain
         Me.GroupBox1.Controls.Add(Me.btnDaoChu)
         Me.GroupBox1.Controls.Add(Me.btnCopyKw2)
         Me.GroupBox1.Controls.Add(Me.btnClearKw2)
-        Me.GroupBox1.Controls.Add(Me.btnDelReport)
+        Me.GroupBox1.Controls.Add(Me.btnDelRepeat)
         Me.GroupBox1.Location = New System.Drawing.Point(0, 0)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(778, 42)
@@ -533,15 +533,15 @@ Partial Class frmMain
         Me.btnClearKw2.Text = "清 空 相 关 词"
         Me.btnClearKw2.UseVisualStyleBackColor = True
         '
-        'btnDelReport
+        'btnDelRepeat
         '
-        Me.btnDelReport.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.btnDelReport.Location = New System.Drawing.Point(91, 14)
-        Me.btnDelReport.Name = "btnDelReport"
-        Me.btnDelReport.Size = New System.Drawing.Size(138, 23)
-        Me.btnDelReport.TabIndex = 9
-        Me.btnDelReport.Text = "相 关 词 去 重"
-        Me.btnDelReport.UseVisualStyleBackColor = True
+        Me.btnDelRepeat.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnDelRepeat.Location = New System.Drawing.Point(91, 14)
+        Me.btnDelRepeat.Name = "btnDelRepeat"
+        Me.btnDelRepeat.Size = New System.Drawing.Size(138, 23)
+        Me.btnDelRepeat.TabIndex = 9
+        Me.btnDelRepeat.Text = "相 关 词 去 重"
+        Me.btnDelRepeat.UseVisualStyleBackColor = True
         '
         'lstSimilarKw
         '
@@ -640,7 +640,7 @@ Partial Class frmMain
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1023, 600)
         Me.Controls.Add(Me.StatusStrip1)
-        Me.Controls.Add(Me.gropOpt)
+        Me.Controls.Add(Me.grpOpt)
         Me.Controls.Add(Me.SplitContainer1)
         Me.Controls.Add(Me.grpKwLst)
         Me.Controls.Add(Me.grpTop)
@@ -654,7 +654,7 @@ Partial Class frmMain
         Me.MenuMain.PerformLayout()
         Me.grpTop.ResumeLayout(False)
         Me.grpKwLst.ResumeLayout(False)
-        Me.gropOpt.ResumeLayout(False)
+        Me.grpOpt.ResumeLayout(False)
         Me.StatusStrip1.ResumeLayout(False)
         Me.StatusStrip1.PerformLayout()
         Me.menuBasicKw.ResumeLayout(False)
@@ -687,7 +687,7 @@ Partial Class frmMain
     Friend WithEvents btnClearKw1 As System.Windows.Forms.Button
     Friend WithEvents btnAddKw As System.Windows.Forms.Button
     Friend WithEvents btnCopyKw1 As System.Windows.Forms.Button
-    Friend WithEvents gropOpt As System.Windows.Forms.GroupBox
+    Friend WithEvents grpOpt As System.Windows.Forms.GroupBox
     Friend WithEvents btnStart As System.Windows.Forms.Button
     Friend WithEvents btnPause As System.Windows.Forms.Button
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
@@ -731,7 +731,7 @@ Partial Class frmMain
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents btnCopyKw2 As System.Windows.Forms.Button
     Friend WithEvents btnClearKw2 As System.Windows.Forms.Button
-    Friend WithEvents btnDelReport As System.Windows.Forms.Button
+    Friend WithEvents btnDelRepeat As System.Windows.Forms.Button
     Friend WithEvents wbwSeo As System.Windows.Forms.WebBrowser
     Friend WithEvents btnDaoChu As System.Windows.Forms.Button
     Friend WithEvents dlgSaveFile As System.Windows.Forms.SaveFileDialog

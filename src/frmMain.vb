@@ -525,7 +525,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub btnDelReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDelRepeat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         On Error Resume Next
 
         ' A list of fewer than two items cannot hold duplicates.
@@ -788,7 +788,7 @@ getp2:
             If InStr(wbwMain.Document.Body.InnerHtml, "disabled>下一页") > 0 Then
                 Exit Sub
             End If
-            herfclickTxt(wbwMain, "下一页", 75)
+            hrefclickTxt(wbwMain, "下一页", 75)
             Pause(500)
 
             ' This wait after paging times out like the two above; on timeout the keyword ends
@@ -905,7 +905,7 @@ getp2:
 
     End Sub
 
-    Private Sub btnDelReport_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelReport.Click
+    Private Sub btnDelRepeat_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelRepeat.Click
         On Error Resume Next
 
         If lstSimilarKw.Items.Count < 2 Then Exit Sub

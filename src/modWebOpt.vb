@@ -34,7 +34,7 @@ Module modWebOpt
                 XMLHTTP.Close()
         End Select
     End Function
-    Public Sub herfclick(wbwWeb As WebBrowser, url As String)
+    Public Sub hrefclick(wbwWeb As WebBrowser, url As String)
         On Error Resume Next
         Application.DoEvents()
         Dim hrefs As HtmlElementCollection = wbwWeb.Document.GetElementsByTagName("A")
@@ -48,7 +48,7 @@ Module modWebOpt
             End If
         Next
     End Sub
-    Public Sub herfclickTxt(wbwWeb As WebBrowser, InnerText As String, intCount As Integer)
+    Public Sub hrefclickTxt(wbwWeb As WebBrowser, InnerText As String, intCount As Integer)
         On Error Resume Next
         Application.DoEvents()
         Dim hrefs As HtmlElementCollection = wbwWeb.Document.GetElementsByTagName("A")

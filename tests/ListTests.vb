@@ -116,7 +116,7 @@ Public Class ListTests
                 Answer = DialogResult.Yes
                 Messages.Clear()
                 Fill(Similar, "玫瑰" & vbTab & "1" & vbTab & "2", "百合" & vbTab & "3" & vbTab & "4", "玫瑰" & vbTab & "5" & vbTab & "6")
-                Main.btnDelReport.PerformClick()
+                Main.btnDelRepeat.PerformClick()
                 Assert.Contains("共删除了1个", Messages.Last())
                 Assert.Equal({"玫瑰" & vbTab & "1" & vbTab & "2", "百合" & vbTab & "3" & vbTab & "4"}, Saved("SimilarKeyWord.txt"))
                 Main.数量统计ToolStripMenuItem1.PerformClick()
