@@ -761,16 +761,16 @@ getp2:
         Do While True
             Application.DoEvents()
 
-            Dim strBasicKw As String = wbwMain.Document.GetElementById("addKeySearchKeyTable_keyByKey0").InnerHtml
+            Dim strKwTable As String = wbwMain.Document.GetElementById("addKeySearchKeyTable_keyByKey0").InnerHtml
 
             ' The three arrays are built from the same table HTML and paired by position. Row i
             ' takes keyword i, search volume i and competition i, so they must come out in the
             ' same order and length.
-            Dim SimilarKw() As String = Split(FindStrMulti(strBasicKw, "keyword=""", """", vbCrLf), vbCrLf)
+            Dim SimilarKw() As String = Split(FindStrMulti(strKwTable, "keyword=""", """", vbCrLf), vbCrLf)
             ' The end marker is the percent sign, so the column keeps a bare number. A quote left
             ' from the width attribute is stripped when the row is added.
-            Dim Ranks() As String = Split(FindStrMulti(strBasicKw, "/j2.jpg"" width=", "%", vbCrLf), vbCrLf)
-            Dim Ranks2() As String = Split(FindStrMulti(strBasicKw, "/j22.jpg"" width=", "%", vbCrLf), vbCrLf)
+            Dim Ranks() As String = Split(FindStrMulti(strKwTable, "/j2.jpg"" width=", "%", vbCrLf), vbCrLf)
+            Dim Ranks2() As String = Split(FindStrMulti(strKwTable, "/j22.jpg"" width=", "%", vbCrLf), vbCrLf)
             Dim i As Integer
             For i = 0 To UBound(SimilarKw)
                 Application.DoEvents()

@@ -23,15 +23,13 @@ Module modWebOpt
         Dim MyWebClient As New WebClient
         Select Case BianMa
             Case 1 'gb2312
-                Dim XMLHTTP As StreamReader = New StreamReader(MyWebClient.OpenRead(strWebUrl), System.Text.Encoding.Default)
-                Dim XMLHTTP_cl As String = XMLHTTP.ReadToEnd
-                GetWebCode = XMLHTTP_cl
-                XMLHTTP.Close()
+                Dim MyReader As StreamReader = New StreamReader(MyWebClient.OpenRead(strWebUrl), System.Text.Encoding.Default)
+                GetWebCode = MyReader.ReadToEnd
+                MyReader.Close()
             Case 2 'utf-8
-                Dim XMLHTTP As StreamReader = New StreamReader(MyWebClient.OpenRead(strWebUrl), System.Text.Encoding.UTF8)
-                Dim XMLHTTP_cl As String = XMLHTTP.ReadToEnd
-                GetWebCode = XMLHTTP_cl
-                XMLHTTP.Close()
+                Dim MyReader As StreamReader = New StreamReader(MyWebClient.OpenRead(strWebUrl), System.Text.Encoding.UTF8)
+                GetWebCode = MyReader.ReadToEnd
+                MyReader.Close()
         End Select
     End Function
     Public Sub hrefclick(wbwWeb As WebBrowser, url As String)
