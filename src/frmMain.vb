@@ -43,7 +43,7 @@ Public Class frmMain
         Dim i As Integer
         For i = 0 To txtName.Lines.GetUpperBound(0)
             Application.DoEvents()
-            If txtName.Lines(i).ToString.Trim <> "" Then lstBasicKw.Items.Add(txtName.Lines(i).Trim)
+            If txtName.Lines(i).Trim <> "" Then lstBasicKw.Items.Add(txtName.Lines(i).Trim)
         Next
 
     End Sub
@@ -1059,7 +1059,6 @@ getp2:
     End Sub
 
     Private Sub ToolURL_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolURL.KeyDown
-        On Error Resume Next
         On Error Resume Next
 
         ' Manual navigation is allowed only while idle, so the user cannot pull the browser away

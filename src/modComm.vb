@@ -184,7 +184,7 @@ Module modComm
     ''' zero, so a byte below &amp;H10 gives one character. ASCIIEncoding turns each non-ASCII
     ''' character into "?" before hashing.
     ''' </summary>
-    Public Function [MD5](ByVal strSource As String, ByVal Code As Short) As String
+    Public Function MD5(ByVal strSource As String, ByVal Code As Short) As String
         On Error Resume Next
         Application.DoEvents()
         Dim i As Integer, strRtn As String, _
@@ -331,11 +331,7 @@ Module modComm
     Public Function Timer1() As Long
         On Error Resume Next
         Application.DoEvents()
-        Dim intSec As Integer
-        Dim tsTime As TimeSpan
-        Dim dtNow As Date = Now
-        tsTime = dtNow.TimeOfDay
-        intSec = tsTime.Hours * 3600 + tsTime.Minutes * 60 + tsTime.Seconds
-        Timer1 = intSec
+        Dim tsTime As TimeSpan = Now.TimeOfDay
+        Timer1 = tsTime.Hours * 3600 + tsTime.Minutes * 60 + tsTime.Seconds
     End Function
 End Module

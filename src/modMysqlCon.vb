@@ -3,7 +3,7 @@ Module modMysqlCon
     Public MyConn As New MySqlConnection   'MySqlConnection类MySqlCommandMySql语句对象       
     Public Function OpenMysqlConn() As Boolean  '函数 打开数据库
         Application.DoEvents()
-        Dim ConStr As String = [String].Format("server={0};user id={1}; password={2}; database=softuser; pooling=false", "db.softsite.example", "softuser", "<DB_PASSWORD>")
+        Dim ConStr As String = String.Format("server={0};user id={1}; password={2}; database=softuser; pooling=false", "db.softsite.example", "softuser", "<DB_PASSWORD>")
         ' Every open replaces MyConn with a new connection. Because pooling=false, each open is a
         ' fresh server connection.
         MyConn = New MySqlConnection(ConStr)

@@ -45,18 +45,17 @@ Err_Proc:
         Dim lines() As String = System.IO.File.ReadAllLines(strFilePath, System.Text.Encoding.Default)
         For i As Integer = 0 To lines.Length - 1
             Application.DoEvents()
-            Dim c As Object = lines(i)
-            Dim pd As String() = Split(c, vbTab)
+            Dim pd As String() = Split(lines(i), vbTab)
             Select Case Lei
                 Case 1
-                    lstName.Items.Add(c.ToString.Trim)
+                    lstName.Items.Add(lines(i).Trim)
                 Case 2
-                    lstName.Items.Add(pd(0).ToString.Trim)
-                    lstName.Items(lstName.Items.Count - 1).SubItems.Add(pd(1).ToString.Trim)
+                    lstName.Items.Add(pd(0).Trim)
+                    lstName.Items(lstName.Items.Count - 1).SubItems.Add(pd(1).Trim)
                 Case 3
-                    lstName.Items.Add(pd(0).ToString.Trim)
-                    lstName.Items(lstName.Items.Count - 1).SubItems.Add(pd(1).ToString.Trim)
-                    lstName.Items(lstName.Items.Count - 1).SubItems.Add(pd(2).ToString.Trim)
+                    lstName.Items.Add(pd(0).Trim)
+                    lstName.Items(lstName.Items.Count - 1).SubItems.Add(pd(1).Trim)
+                    lstName.Items(lstName.Items.Count - 1).SubItems.Add(pd(2).Trim)
             End Select
         Next
     End Sub
